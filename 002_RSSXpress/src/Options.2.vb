@@ -1,0 +1,7 @@
+Partial Public Class Options
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer Stuff "
+
+#End Region
+End Class
