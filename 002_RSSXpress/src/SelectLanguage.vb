@@ -21,7 +21,7 @@ Partial Public Class SelectLanguage
         Dim lang() As String = Directory.GetFiles(System.Windows.Forms.Application.StartupPath & "\lang\")
         Dim nomdufichier() As String
         For Each langueDIR In lang
-            nomdufichier = langueDIR.Split("\"c)
+            nomdufichier = langueDIR.Split("\"c, "/"c)
             ' Each file name up to its first dot becomes an entry: "Français.lng" gives
             ' "Français", "en.us.lng" gives "en". A name with no dot makes Substring throw.
             LanguageComboBox.Items.Add(nomdufichier(nomdufichier.Length - 1).Substring(0, nomdufichier(nomdufichier.Length - 1).IndexOf(".")))
