@@ -299,6 +299,7 @@ Partial Class Form1
         Me.ListView1.SmallImageList = Me.imagesListview
         Me.ListView1.TabIndex = 8
         Me.ListView1.View = System.Windows.Forms.View.Details
+        Me.ProtectedHeader.Text = ""
         Me.ProtectedHeader.Width = 20
         Me.DateHeader.Width = 120
         Me.TitleHeader.Width = 350
