@@ -88,6 +88,12 @@ Namespace Global.AxSHDocVw
             RaiseEvent NavigateComplete2(Me, New DWebBrowserEvents2_NavigateComplete2Event(LocationURL))
         End Sub
 
+        ' Lays the page out when shown: Mono skips it while the control sits in a hidden tab page.
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            PerformLayout()
+        End Sub
+
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 

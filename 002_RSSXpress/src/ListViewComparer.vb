@@ -35,21 +35,11 @@ Class ListViewComparer
             string_y = item_y.SubItems(m_ColumnNumber).Text
         End If
 
-        ' Column 1 must hold "d/mm/yyyy h:mm" with a two-digit month. It is rewritten as
-        ' "yyyymmdd hh:mm" so that text order matches time order; for example, "9:30" becomes
-        ' "09:30" and sorts before "10:15". A value without a space throws here.
+        ' Column 1 holds the date as the list wrote it (the current culture's format). It is
+        ' rewritten as "yyyyMMdd HH:mm:ss" so that text order matches time order.
         If m_ColumnNumber = 1 Then
-            Dim tmpDate() As String
-            tmpDate = string_x.Split(" ")
-            If tmpDate(1).Split(":")(0).Length = 1 Then tmpDate(1) = "0" & tmpDate(1)
-            If tmpDate(0).Split("/")(0).Length = 1 Then tmpDate(0) = "0" & tmpDate(0)
-            string_x = tmpDate(0).Substring(6, 4) & tmpDate(0).Substring(3, 2) & tmpDate(0).Substring(0, 2) & " " & tmpDate(1)
-
-            tmpDate = string_y.Split(" ")
-            If tmpDate(1).Split(":")(0).Length = 1 Then tmpDate(1) = "0" & tmpDate(1)
-            If tmpDate(0).Split("/")(0).Length = 1 Then tmpDate(0) = "0" & tmpDate(0)
-            string_y = tmpDate(0).Substring(6, 4) & tmpDate(0).Substring(3, 2) & tmpDate(0).Substring(0, 2) & " " & tmpDate(1)
-
+            string_x = CDate(string_x).ToString("yyyyMMdd HH:mm:ss")
+            string_y = CDate(string_y).ToString("yyyyMMdd HH:mm:ss")
         End If
 
         ' Compare them.

@@ -223,13 +223,14 @@ Public Class RSStreeview
         removeUnread(node, getNbUnread(node))
     End Sub
 
-    ' Marks read, in the database and the tree, every news of the feeds under node.
+    ' Marks read, in the database and the tree, the news of the feeds in the folders under node
+    ' ("Mark all read" on My feeds, which then does the feeds at its root itself).
     Public Sub MarkAllFeedsAsUnread(ByVal node As TreeNode)
         For Each child As TreeNode In node.Nodes
             If isFolder(child) Then
-                MarkAllFeedsAsUnread(child)
-            ElseIf isFeed(child) AndAlso getNbUnread(child) > 0 Then
-                MarkAllNewsAsRead(child)
+                For Each feed As TreeNode In child.Nodes
+                    If getNbUnread(feed) > 0 Then MarkAllNewsAsRead(feed)
+                Next
             End If
         Next
     End Sub
