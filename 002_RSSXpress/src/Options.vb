@@ -1547,7 +1547,8 @@ Partial Public Class Options
     ''' </summary>
     Private Function lancementAutoActif() As Boolean
         Dim Key As RegistryKey
-        Key = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False)
+        ' CreateSubKey opens the key, making it first where it is missing (Mono's registry starts empty).
+        Key = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
         ' GetValue returns Nothing when the value is missing, and in VB Nothing = "" is True. A
         ' missing value and an empty value both count as off.
         If Key.GetValue(Application.ProductName) = "" Then

@@ -32,6 +32,9 @@ Public Class RSStreeview
         Dim title As String = optionsINI.ReadString("Appearance", "myFeeds")
         If title = "" Then title = langueINI.ReadString("Treeview", "MyFeeds")
         Nodes.Clear()
+        ' The items' font and colour are those chosen in Options (treeviewFont*).
+        Font = New Font(optionsINI.ReadString("Advanced", "treeviewFontName"), Single.Parse(optionsINI.ReadString("Advanced", "treeviewFontSize")), Font.Style)
+        ForeColor = Color.FromName(optionsINI.ReadString("Advanced", "treeviewFontColor"))
         TreeViewNodeSorter = Me
         addNode(Nodes, New Folder(0, title), 0)
         addNode(Nodes, New Feed(-1, -1, langueINI.ReadString("Treeview", "RSSXpressNews"), Form1.RSSXPressWebsite, "", "", Form1.RSSXPressWebsite & "/", 0, False), 1)
