@@ -743,7 +743,6 @@ Partial Public Class Options
         '
         'SoundNotificationGroupBox
         '
-        Me.SoundNotificationGroupBox.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SoundNotificationGroupBox.Controls.Add(Me.ChangeSoundButton)
         Me.SoundNotificationGroupBox.Controls.Add(Me.testSoundButton)
         Me.SoundNotificationGroupBox.Controls.Add(Me.FileLabel)
