@@ -743,7 +743,6 @@ Partial Public Class Options
         '
         'SoundNotificationGroupBox
         '
-        Me.SoundNotificationGroupBox.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SoundNotificationGroupBox.Controls.Add(Me.ChangeSoundButton)
         Me.SoundNotificationGroupBox.Controls.Add(Me.testSoundButton)
         Me.SoundNotificationGroupBox.Controls.Add(Me.FileLabel)
@@ -1547,7 +1546,8 @@ Partial Public Class Options
     ''' </summary>
     Private Function lancementAutoActif() As Boolean
         Dim Key As RegistryKey
-        Key = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", False)
+        ' CreateSubKey opens the key, making it first where it is missing (Mono's registry starts empty).
+        Key = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
         ' GetValue returns Nothing when the value is missing, and in VB Nothing = "" is True. A
         ' missing value and an empty value both count as off.
         If Key.GetValue(Application.ProductName) = "" Then
