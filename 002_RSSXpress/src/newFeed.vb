@@ -117,7 +117,7 @@ Public Class newFeed
             ' reading the address as RSS. A second failure ends in a single connection or proxy
             ' message.
             Try
-                If Not optionsINI.ReadString("Connection", "useProxy") Then
+                If Not CBool(optionsINI.ReadString("Connection", "useProxy")) Then
                     feed_rss = Rss.RssFeed.Read(UrlBox.Text)
                 End If
                 'Autofill
