@@ -64,9 +64,9 @@ Public Class FeedTests
         server.Close()
     End Sub
 
-    ''' <summary>Waits, pumping the window's messages, until the refresh threads have ended.</summary>
+    ''' <summary>Waits, pumping the window's messages, until the refresh threads and then the news list's have ended.</summary>
     Private Shared Sub WaitForRefresh(ByVal window As RSSXpress.Form1)
-        For Each name As String In {"thread_update", "thread_TreenodeUpdate"}
+        For Each name As String In {"thread_update", "thread_TreenodeUpdate", "thread_displayNewsInListview"}
             Dim worker As Thread = FieldOf(window, name)
             While worker IsNot Nothing AndAlso worker.IsAlive
                 Application.DoEvents()
