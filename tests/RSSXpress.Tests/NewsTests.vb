@@ -37,6 +37,7 @@ Public Class NewsTests
     End Sub
 
     Private Function Titles(ByVal w As RSSXpress.Form1) As String
+        CType(FieldOf(w, "thread_displayNewsInListview"), Threading.Thread).Join()
         Return String.Join(",", w.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & If(i.Font.Bold, "*", "")))
     End Function
 
