@@ -225,7 +225,6 @@ Public Class NewsTests
             Assert.Equal({"You can't modify the RSS Xpress items.", "You can't remove this item."}, Dialogs.Skip(2))
 
             Dim icon As String = Path.Combine(Application.StartupPath, "temp", "feedsIcons", "3.ico")
-            Directory.CreateDirectory(Path.GetDirectoryName(icon))
             File.WriteAllText(icon, "")
             Answer = DialogResult.Yes
             SelectNode(w, "Science")

@@ -195,7 +195,6 @@ Public Class OptionsExitTests
             "CREATE TABLE waste (b BLOB); INSERT INTO waste VALUES (zeroblob(200000)); DROP TABLE waste;")
         Assert.NotEqual(0L, Sql("PRAGMA freelist_count"))
         Dim backups As String = Path.Combine(ConfigDir, "backups")
-        Directory.CreateDirectory(backups)
         Array.ForEach(Directory.GetFiles(backups), AddressOf File.Delete)
         For Each old As String In {"2020_01_01", "2021_06_01", "2020_12_31"}
             File.WriteAllText(Path.Combine(backups, "RSSXPress " & old & ".mdb"), "")
