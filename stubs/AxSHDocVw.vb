@@ -35,7 +35,11 @@ Namespace Global.AxSHDocVw
 
         Public Sub Navigate(ByVal url As String)
             Dim e As New DWebBrowserEvents2_BeforeNavigate2Event(url)
-            RaiseEvent BeforeNavigate2(Me, e)
+            ' As through COM, a handler's exception goes back to the control as a failed call: the navigation goes on
+            Try
+                RaiseEvent BeforeNavigate2(Me, e)
+            Catch ex As Exception
+            End Try
             If e.cancel Then Return
             history.RemoveRange(position + 1, history.Count - position - 1)
             history.Add(url)
@@ -85,7 +89,10 @@ Namespace Global.AxSHDocVw
             s = WebUtility.HtmlDecode(Regex.Replace(s, "<[^>]*>", ""))
             page.Text = Regex.Replace(s, "( *\r\n *)+", vbCrLf).Trim()
             _ReadyState = SHDocVw.tagREADYSTATE.READYSTATE_COMPLETE
-            RaiseEvent NavigateComplete2(Me, New DWebBrowserEvents2_NavigateComplete2Event(LocationURL))
+            Try
+                RaiseEvent NavigateComplete2(Me, New DWebBrowserEvents2_NavigateComplete2Event(LocationURL))
+            Catch ex As Exception
+            End Try
         End Sub
 
         ' Lays the page out when shown: Mono skips it while the control sits in a hidden tab page.

@@ -106,6 +106,12 @@ Public Class NewsTests
             Assert.Equal("Distro*,Kernel,Old", Titles(w))
             CallPrivate(w, "ListView1_KeyUp", w.ListView1, New KeyEventArgs(Keys.A Or Keys.Control))
             Assert.Equal(3, w.ListView1.SelectedItems.Count)
+
+            ' A page that is no stored news (the welcome page) loads in the preview; a stored news' link opens its tab instead.
+            w.Browser.Navigate("http://127.0.0.1:1/welcome.php")
+            Assert.Equal("http://127.0.0.1:1/welcome.php", w.Browser.LocationURL)
+            w.Browser.Navigate("http://127.0.0.1:1/d")
+            Assert.Equal(2, w.onglets.TabPages(2).Tag)
         End Using
     End Sub
 
