@@ -115,6 +115,37 @@ Public Class NewsTests
         End Using
     End Sub
 
+    ' Presses a mouse button on the news as the list sees it: MouseDown, then (for a right click, after its menu command) Click.
+    Private Sub Press(ByVal w As RSSXpress.Form1, ByVal button As MouseButtons, ByVal title As String)
+        SelectItems(w, title)
+        Dim at As Point = w.ListView1.SelectedItems(0).Bounds.Location + New Size(2, 2)
+        CallPrivate(w, "ListView1_MouseDown", w.ListView1, New MouseEventArgs(button, 1, at.X, at.Y, 0))
+        If button = MouseButtons.Right Then CallPrivate(w, "ListviewMenuUnread_Click", w, EventArgs.Empty)
+        CallPrivate(w, "ListView1_Click", w.ListView1, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub ReadDelayMarksOnlyTheNewsStillSelectedAfterALeftClick()
+        Using w As RSSXpress.Form1 = Start()
+            Call New RSSXpress.INIReader(OptionsFile).Write("Advanced", "timeBeforeNewsRead", 5)
+            SelectNode(w, "Linux")
+            Press(w, MouseButtons.Left, "Kernel")
+            Assert.True(w.TimerMarkRead.Enabled)
+            Assert.Equal(False, Sql("SELECT itemRead FROM items WHERE id=1"))
+            SelectItems(w)
+            CallPrivate(w, "TimerMarkRead_Tick", w, EventArgs.Empty)
+            Assert.Equal(False, Sql("SELECT itemRead FROM items WHERE id=1"))
+
+            Press(w, MouseButtons.Left, "Kernel")
+            CallPrivate(w, "TimerMarkRead_Tick", w, EventArgs.Empty)
+            Assert.Equal(True, Sql("SELECT itemRead FROM items WHERE id=1"))
+            ' Mark as unread from the context menu stays: the right click starts no read delay
+            Press(w, MouseButtons.Right, "Kernel")
+            Assert.False(w.TimerMarkRead.Enabled)
+            Assert.Equal(False, Sql("SELECT itemRead FROM items WHERE id=1"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MarkReadAndUnreadForTheSelectionAFeedAFolderAndMyFeeds()
         Using w As RSSXpress.Form1 = Start()
