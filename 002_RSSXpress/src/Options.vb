@@ -640,7 +640,6 @@ Partial Public Class Options
         Me.MoreNewsPreviewLabel.TabIndex = 39
         Me.MoreNewsPreviewLabel.TabStop = True
         Me.MoreNewsPreviewLabel.Text = "More news preview"
-        Me.MoreNewsPreviewLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'DefaultNewsPreviewButton
         '
@@ -856,7 +855,6 @@ Partial Public Class Options
         Me.MoreNotifiersLabel.TabIndex = 38
         Me.MoreNotifiersLabel.TabStop = True
         Me.MoreNotifiersLabel.Text = "More notifiers"
-        Me.MoreNotifiersLabel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'TestNotifierButton
         '
@@ -1891,8 +1889,8 @@ Partial Public Class Options
     End Sub
 
     Private Sub proxyAddress_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles proxyAddress.Validating
-        ' The address is read back with Dns.GetHostByAddress, which takes an IP address.
-        If System.Net.IPAddress.TryParse(proxyAddress.Text, Nothing) Then
+        ' The address is read back with Dns.GetHostByAddress, which takes an IP address, and only while the proxy is used.
+        If Not useProxy.Checked OrElse System.Net.IPAddress.TryParse(proxyAddress.Text, Nothing) Then
             ErrorProvider1.SetError(sender, "")
         Else
             ErrorProvider1.SetError(sender, langueINI.ReadString("Options", "YouHaveToTypeAnIPAddress"))
@@ -1901,7 +1899,7 @@ Partial Public Class Options
     End Sub
 
     Private Sub proxyPort_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles proxyPort.Validating
-        validateInteger(sender, e, 1, 65535)
+        If useProxy.Checked Then validateInteger(sender, e, 1, 65535) Else ErrorProvider1.SetError(sender, "")
     End Sub
 
     Private Sub nbDaysNewsArchived_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles nbDaysNewsArchived.Validating

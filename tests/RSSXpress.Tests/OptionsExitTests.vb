@@ -27,6 +27,10 @@ Public Class OptionsExitTests
             Assert.False(Refused(dialog, dialog.DescriptionCharLimit, "0"))
             Assert.True(Refused(dialog, dialog.TimeBeforeNewsReadTextBox, "-1"))
             Assert.False(Refused(dialog, dialog.TimeBeforeNewsReadTextBox, "5"))
+            ' The proxy boxes are checked only while the proxy is used
+            Assert.False(Refused(dialog, dialog.proxyPort, ""))
+            Assert.False(Refused(dialog, dialog.proxyAddress, ""))
+            dialog.useProxy.Checked = True
             Assert.True(Refused(dialog, dialog.proxyPort, "65536"))
             Assert.False(Refused(dialog, dialog.proxyPort, "8080"))
             Assert.True(Refused(dialog, dialog.proxyAddress, "proxy"))
