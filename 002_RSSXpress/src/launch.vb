@@ -10,6 +10,8 @@ Module launch
         If optionsINI.ReadString("Parameters", "language") = "" OrElse Not System.IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\lang\" & optionsINI.ReadString("Parameters", "language") & ".lng") Then
             Dim frmSelectLanguage As New SelectLanguage()
             frmSelectLanguage.ShowDialog()
+            ' Cancel leaves no language file chosen and ends the program (its Application.Exit finds no message loop yet).
+            If Not System.IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\lang\" & optionsINI.ReadString("Parameters", "language") & ".lng") Then Exit Sub
         End If
         System.Windows.Forms.Application.Run(New Form1())
     End Sub

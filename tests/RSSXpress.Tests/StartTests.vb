@@ -20,6 +20,26 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub CancelInTheFirstLanguageDialogEndsTheProgram()
+        Reset()
+        Call New RSSXpress.INIReader(OptionsFile).Write("Parameters", "language", "")
+        Dim shown As New List(Of String)
+        Dim answer As New Timer With {.Interval = 50}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.Visible).ToList()
+                                        shown.Add(f.GetType().Name)
+                                        If TypeOf f Is RSSXpress.SelectLanguage Then CType(f, RSSXpress.SelectLanguage).CancelButton.PerformClick()
+                                        If TypeOf f Is RSSXpress.Form1 Then f.Dispose()
+                                    Next
+                                End Sub
+        answer.Start()
+        RSSXpress.launch.Main()
+        answer.Dispose()
+        Assert.Contains("SelectLanguage", shown)
+        Assert.DoesNotContain("Form1", shown)
+    End Sub
+
+    <Fact>
     Public Sub SettingsFollowWindowsIniRules()
         Dim file As String = Path.Combine(ConfigDir, "rules.ini")
         IO.File.WriteAllText(file, "; kept" & vbLf & "[Appearance]" & vbLf & "PlaySound = True " & vbLf & "url=http://a/?b=c" & vbLf)
