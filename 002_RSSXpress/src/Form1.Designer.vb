@@ -149,6 +149,7 @@ Partial Class Form1
         Me.StatusBarLanguagePanel = New System.Windows.Forms.StatusBarPanel
         Me.StatusBarProgressBarPanel = New System.Windows.Forms.StatusBarPanel
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar
+        Me.Panel1 = New System.Windows.Forms.Panel
         Me.onglets = New System.Windows.Forms.TabControl
         Me.TabPage1 = New System.Windows.Forms.TabPage
         Me.ListView1 = New System.Windows.Forms.ListView
@@ -268,6 +269,12 @@ Partial Class Form1
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.Step = 1
         '
+        'Panel1 holds onglets, whose TabPageBrowser pages reach Form1 as their third parent up
+        '
+        Me.Panel1.Controls.Add(Me.onglets)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Panel1.Name = "Panel1"
+        '
         'onglets: TabPage1 holds the feeds tree (added by InitTreeview), the news list and the preview
         '
         Me.onglets.Controls.Add(Me.TabPage1)
@@ -325,7 +332,7 @@ Partial Class Form1
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(780, 540)
-        Me.Controls.Add(Me.onglets)
+        Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.StatusBar1)
         Me.Controls.Add(Me.ToolBar1)
         Me.Menu = Me.MainMenu1

@@ -379,6 +379,9 @@ Public Class NewsTests
             Dim strip As Rectangle = w.onglets.GetTabRect(0)
             CallPrivate(w, "onglets_MouseWheel", w.onglets, New MouseEventArgs(MouseButtons.None, 0, strip.X + 5, strip.Y + 5, -120))
             Assert.Equal(1, w.onglets.SelectedIndex)
+            ' The tab's e-mail button sends the list's selected news, as the list's "By e-mail" item does
+            Dim tab As RSSXpress.TabPageBrowser = w.onglets.TabPages(1)
+            CallPrivate(tab, "navigation_ButtonClick", Nothing, New ToolBarButtonClickEventArgs(tab.buttonEmail))
             CallPrivate(w, "MenuCloseTabPageBrowser_Click", w, EventArgs.Empty)
             Assert.Equal("My feeds,Big", String.Join(",", w.onglets.TabPages.Cast(Of TabPage).Select(Function(t) t.Text)))
             CallPrivate(w, "MenuCloseAllTheOpenTabs_Click", w, EventArgs.Empty)
