@@ -274,6 +274,7 @@ Partial Class Form1
         Me.Panel1.Controls.Add(Me.onglets)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Name = "Panel1"
+        Me.Panel1.TabIndex = 1
         '
         'onglets: TabPage1 holds the feeds tree (added by InitTreeview), the news list and the preview
         '
