@@ -382,7 +382,7 @@ Public Class NewsTests
             ' The tab's e-mail button sends the list's selected news, as the list's "By e-mail" item does
             Dim tab As RSSXpress.TabPageBrowser = w.onglets.TabPages(1)
             CallPrivate(tab, "navigation_ButtonClick", Nothing, New ToolBarButtonClickEventArgs(tab.buttonEmail))
-            w.onglets.SelectedIndex = 2 : Exit Sub
+            w.onglets.SelectedIndex = 2
             CType(w.onglets.TabPages(2), RSSXpress.TabPageBrowser).urlBox.Select()
             CallPrivate(w, "MenuCloseTabPageBrowser_Click", w, EventArgs.Empty)
             Assert.Equal("My feeds,Kernel", String.Join(",", w.onglets.TabPages.Cast(Of TabPage).Select(Function(t) t.Text)))
