@@ -119,6 +119,9 @@ Public Class newFeed
             Try
                 If Not CBool(optionsINI.ReadString("Connection", "useProxy")) Then
                     feed_rss = Rss.RssFeed.Read(UrlBox.Text)
+                Else
+                    Dim proxyHost As System.Net.IPHostEntry = System.Net.Dns.GetHostByAddress(optionsINI.ReadString("Connection", "proxyAddress"))
+                    feed_rss = Rss.RssFeed.Read(UrlBox.Text, New WebProxy(proxyHost.HostName, Integer.Parse(optionsINI.ReadString("Connection", "proxyPort"))))
                 End If
                 'Autofill
                 TitleBox.Text = HttpUtility.HtmlDecode(feed_rss.Channels(0).Title)

@@ -116,6 +116,13 @@ Public Class FeedTests
                 Assert.True(File.Exists(Path.Combine(IconsDir, id & ".ico")))
                 Assert.True(tree.findFeedByIdInTreeview(id).ImageIndex > 1)
             Next
+            ' With the options' proxy (this server), an RSS address is read as well
+            Dim ini As New RSSXpress.INIReader(OptionsFile)
+            ini.Write("Connection", "useProxy", "True")
+            ini.Write("Connection", "proxyAddress", "127.0.0.1")
+            ini.Write("Connection", "proxyPort", New Uri(base).Port)
+            dialog = NewFeedDialog(window, base & "rss.xml")
+            Assert.Equal("Local RSS|True", dialog.TitleBox.Text & "|" & dialog.PageDescription.Visible)
             Assert.Empty(Dialogs)
         End Using
     End Sub
