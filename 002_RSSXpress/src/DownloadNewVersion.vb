@@ -68,7 +68,7 @@ Public Class DownloadNewVersion
         Dim response As WebResponse
 
 
-        fr = New FileStream(Application.StartupPath.ToString + "\" + "RSS Xpress setup.exe", FileMode.OpenOrCreate, FileAccess.Write)
+        fr = New FileStream(Application.StartupPath.ToString + "\" + "RSS Xpress setup.exe", FileMode.Create, FileAccess.Write)
         request = WebRequest.Create("http://updates.example/" + "RSS Xpress setup.exe")
 
         response = request.GetResponse()
@@ -108,6 +108,7 @@ Public Class DownloadNewVersion
         ReceiveStream.Close()
         fr.Close()
         response.Close()
+        wResp.Close()
 
         buttonAction = "Install"
         Me.Button1.Text = Me.langueINI.ReadString("Update", "Install")

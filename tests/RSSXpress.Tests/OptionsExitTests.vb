@@ -143,7 +143,8 @@ Public Class OptionsExitTests
         Reset()
         Dim server As TcpListener = Serve("1.10")
         Dim setup As String = Path.Combine(Application.StartupPath, "RSS Xpress setup.exe")
-        File.Delete(setup)
+        ' An older, longer setup is replaced whole
+        File.WriteAllText(setup, New String("x"c, 200))
         Dim direct As IWebProxy = WebRequest.DefaultWebProxy
         WebRequest.DefaultWebProxy = New WebProxy(Site(server), True)
         Dim state As String = ""
@@ -166,7 +167,7 @@ Public Class OptionsExitTests
             server.Stop()
         End Try
         Assert.Equal("Ready to download|Download finished. Click on ""Install"".|Install", state)
-        Assert.StartsWith("GET http://updates.example/RSS%20Xpress%20setup.exe ", File.ReadAllText(setup))
+        Assert.Matches("^GET http://updates.example/RSS%20Xpress%20setup.exe HTTP/1\.[01]$", File.ReadAllText(setup))
     End Sub
 
     <Fact>
