@@ -11,11 +11,11 @@ Module sendEmail
             mailUrl = "mailto:" & mailUrl
         End If
         If Subject <> "" Then
-            mailUrl = mailUrl & "?subject=" & Subject
+            mailUrl = mailUrl & "?subject=" & Uri.EscapeDataString(Subject)
         End If
         If Body <> "" Then
             mailUrl = mailUrl & IIf(Subject = "", "?", "&")
-            mailUrl = mailUrl & "body=" & Body
+            mailUrl = mailUrl & "body=" & Uri.EscapeDataString(Body)
         End If
 
         ' Any failure to launch the mail handler returns False rather than throwing.
