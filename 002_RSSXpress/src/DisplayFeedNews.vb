@@ -65,7 +65,7 @@ Public Class DisplayFeedNews
                 End While
             Finally
                 ' Always close the DataReader and the Connection
-                DataReader.Close()
+                If DataReader IsNot Nothing Then DataReader.Close()
                 Connection.Close()
             End Try
         ElseIf _callerForm.TreeView1.isMyFeeds(node) Then
@@ -98,7 +98,7 @@ Public Class DisplayFeedNews
                 End While
             Finally
                 ' Always close the DataReader and the Connection
-                DataReader.Close()
+                If DataReader IsNot Nothing Then DataReader.Close()
                 Connection.Close()
             End Try
         ElseIf _callerForm.TreeView1.isProtectedNews(node) Then
@@ -125,7 +125,7 @@ Public Class DisplayFeedNews
                 End While
             Finally
                 ' Always close the DataReader and the Connection
-                DataReader.Close()
+                If DataReader IsNot Nothing Then DataReader.Close()
                 Connection.Close()
             End Try
         ElseIf _callerForm.TreeView1.isFolder(node) Then
@@ -160,7 +160,7 @@ Public Class DisplayFeedNews
                 End While
             Finally
                 'Always close the DataReader and the Connection
-                DataReader.Close()
+                If DataReader IsNot Nothing Then DataReader.Close()
                 Connection.Close()
             End Try
         End If

@@ -39,6 +39,7 @@ Public Class ExitApplication
         ButtonYes.Text = langueINI.ReadString("General", "Yes")
         ButtonNo.Text = langueINI.ReadString("General", "No")
         DoNotAskAgainThisQuestion.Text = langueINI.ReadString("ExitApplication", "DoNotAskAgainThisQuestion")
+        MyBase.OnLoad(e)
     End Sub
 
     ''' <summary>

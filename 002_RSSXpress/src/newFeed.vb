@@ -292,7 +292,7 @@ Public Class newFeed
                         feedId = New Feed(reader("id"), reader("folder"), TitleBox.Text, reader("url"), reader("description"), reader("imageUrl"), reader("websiteUrl"), 0, reader("autorefresh"))
                     Finally
                         callerForm.connection.Close()
-                        reader.Close()
+                        If reader IsNot Nothing Then reader.Close()
                     End Try
 
                     Dim newFeed As TreeNode = callerForm.TreeView1.Nodes(0).Nodes.Add(TitleBox.Text)
@@ -318,7 +318,7 @@ Public Class newFeed
                                 feedId = New Feed(reader("id"), reader("folder"), TitleBox.Text, reader("url"), reader("description"), reader("imageUrl"), reader("websiteUrl"), 0, reader("autorefresh"))
                             Finally
                                 callerForm.connection.Close()
-                                reader.Close()
+                                If reader IsNot Nothing Then reader.Close()
                             End Try
                             Dim newFeed As TreeNode = node.Nodes.Add(TitleBox.Text)
                             newFeed.ImageIndex = 1

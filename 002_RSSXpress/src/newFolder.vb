@@ -90,7 +90,7 @@ Public Class newFolder
             folder = New Folder(CInt(dataReader("id")), FolderNameBox.Text)
         Finally
             callerForm.connection.Close()
-            dataReader.Close()
+            If dataReader IsNot Nothing Then dataReader.Close()
         End Try
 
         With callerForm.TreeView1.Nodes(0).Nodes.Add(FolderNameBox.Text)
