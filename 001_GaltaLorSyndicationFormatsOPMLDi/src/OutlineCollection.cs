@@ -9,28 +9,22 @@ namespace GaltaLor.SyndicationFormats.OPMLDirectories
 		/// </summary>
 		public int Add(Outline value) 
 		{
-			int returnedValue;
-			returnedValue = base.List.Add(value);
-			return returnedValue;
+			return base.List.Add(value);
 		}
 
 		public bool Contains(Outline value) 
 		{
-			bool returnedValue;
-			returnedValue = base.List.Contains(value);
-			return returnedValue;
+			return base.List.Contains(value);
 		}
 
 		public void CopyTo(Array array, int index) 
 		{
-			((System.Collections.ICollection) base.List).CopyTo(array, index);
+			base.List.CopyTo(array, index);
 		}
 
 		public int IndexOf(Outline value) 
 		{
-			int returnedValue;
-			returnedValue = base.List.IndexOf(value);
-			return returnedValue;
+			return base.List.IndexOf(value);
 		}
 
 		public void Insert(int index, Outline value) 
@@ -51,8 +45,7 @@ namespace GaltaLor.SyndicationFormats.OPMLDirectories
 		{
 			get 
 			{
-				object returnedObject = ((System.Collections.ICollection) base.List).SyncRoot;
-				return returnedObject;
+				return base.List.SyncRoot;
 			}
 		}
 
@@ -60,8 +53,7 @@ namespace GaltaLor.SyndicationFormats.OPMLDirectories
 		{
 			get
 			{
-				Outline returnedValue = (Outline) base.List[Index];
-				return returnedValue;
+				return (Outline) base.List[Index];
 			}
 			set
 			{
