@@ -12,7 +12,7 @@ Partial Public Class Options
     ''' Maps to winmm PlaySoundA. SND_FILENAME makes the name a file path, and SND_ASYNC returns at
     ''' once instead of waiting for the sound to finish.
     ''' </summary>
-    Private Declare Function HeardSound Lib "winmm.dll" Alias "PlaySoundA" (ByVal lpszName As String, ByVal hModule As Integer, ByVal dwFlags As Integer) As Integer
+    Private Declare Function PlaySoundA Lib "winmm.dll" Alias "PlaySoundA" (ByVal lpszName As String, ByVal hModule As Integer, ByVal dwFlags As Integer) As Integer
     Private Const SND_ASYNC = &H1
     Private Const SND_FILENAME = &H20000
     ''' <summary>
@@ -168,7 +168,7 @@ Partial Public Class Options
     Friend WithEvents playSound As System.Windows.Forms.CheckBox
     Friend WithEvents UserStatsHelpIcon As System.Windows.Forms.PictureBox
     Friend WithEvents EnableAnonymousStats As System.Windows.Forms.CheckBox
-    Friend WithEvents TimeBeforeBarkingNewsReadGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents TimeBeforeMarkingNewsReadGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents secondsLabel As System.Windows.Forms.Label
     Friend WithEvents TimeBeforeNewsReadTextBox As System.Windows.Forms.TextBox
     Friend WithEvents MouseClicksGroupBox As System.Windows.Forms.GroupBox
@@ -276,7 +276,7 @@ Partial Public Class Options
         Me.AnonymousStatsGroupBox = New System.Windows.Forms.GroupBox
         Me.UserStatsHelpIcon = New System.Windows.Forms.PictureBox
         Me.EnableAnonymousStats = New System.Windows.Forms.CheckBox
-        Me.TimeBeforeBarkingNewsReadGroupBox = New System.Windows.Forms.GroupBox
+        Me.TimeBeforeMarkingNewsReadGroupBox = New System.Windows.Forms.GroupBox
         Me.secondsLabel = New System.Windows.Forms.Label
         Me.MouseClicksGroupBox = New System.Windows.Forms.GroupBox
         Me.Characters = New System.Windows.Forms.Label
@@ -306,7 +306,7 @@ Partial Public Class Options
         Me.RefreshPriorityGroupBox.SuspendLayout()
         CType(Me.RefreshPriorityTrackBar, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.AnonymousStatsGroupBox.SuspendLayout()
-        Me.TimeBeforeBarkingNewsReadGroupBox.SuspendLayout()
+        Me.TimeBeforeMarkingNewsReadGroupBox.SuspendLayout()
         Me.MouseClicksGroupBox.SuspendLayout()
         Me.TabControl.SuspendLayout()
         Me.SuspendLayout()
@@ -965,7 +965,7 @@ Partial Public Class Options
         Me.TabPageAdvanced.Controls.Add(Me.AntipopupGroupBox)
         Me.TabPageAdvanced.Controls.Add(Me.RefreshPriorityGroupBox)
         Me.TabPageAdvanced.Controls.Add(Me.AnonymousStatsGroupBox)
-        Me.TabPageAdvanced.Controls.Add(Me.TimeBeforeBarkingNewsReadGroupBox)
+        Me.TabPageAdvanced.Controls.Add(Me.TimeBeforeMarkingNewsReadGroupBox)
         Me.TabPageAdvanced.Controls.Add(Me.MouseClicksGroupBox)
         Me.TabPageAdvanced.Location = New System.Drawing.Point(4, 22)
         Me.TabPageAdvanced.Name = "TabPageAdvanced"
@@ -1063,17 +1063,17 @@ Partial Public Class Options
         Me.EnableAnonymousStats.TabIndex = 17
         Me.EnableAnonymousStats.Text = "Activate"
         '
-        'TimeBeforeBarkingNewsReadGroupBox
+        'TimeBeforeMarkingNewsReadGroupBox
         '
-        Me.TimeBeforeBarkingNewsReadGroupBox.Controls.Add(Me.secondsLabel)
-        Me.TimeBeforeBarkingNewsReadGroupBox.Controls.Add(Me.TimeBeforeNewsReadTextBox)
-        Me.TimeBeforeBarkingNewsReadGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.TimeBeforeBarkingNewsReadGroupBox.Location = New System.Drawing.Point(8, 104)
-        Me.TimeBeforeBarkingNewsReadGroupBox.Name = "TimeBeforeBarkingNewsReadGroupBox"
-        Me.TimeBeforeBarkingNewsReadGroupBox.Size = New System.Drawing.Size(256, 48)
-        Me.TimeBeforeBarkingNewsReadGroupBox.TabIndex = 19
-        Me.TimeBeforeBarkingNewsReadGroupBox.TabStop = False
-        Me.TimeBeforeBarkingNewsReadGroupBox.Text = "Time before marking a news as read"
+        Me.TimeBeforeMarkingNewsReadGroupBox.Controls.Add(Me.secondsLabel)
+        Me.TimeBeforeMarkingNewsReadGroupBox.Controls.Add(Me.TimeBeforeNewsReadTextBox)
+        Me.TimeBeforeMarkingNewsReadGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.TimeBeforeMarkingNewsReadGroupBox.Location = New System.Drawing.Point(8, 104)
+        Me.TimeBeforeMarkingNewsReadGroupBox.Name = "TimeBeforeMarkingNewsReadGroupBox"
+        Me.TimeBeforeMarkingNewsReadGroupBox.Size = New System.Drawing.Size(256, 48)
+        Me.TimeBeforeMarkingNewsReadGroupBox.TabIndex = 19
+        Me.TimeBeforeMarkingNewsReadGroupBox.TabStop = False
+        Me.TimeBeforeMarkingNewsReadGroupBox.Text = "Time before marking a news as read"
         '
         'secondsLabel
         '
@@ -1195,7 +1195,7 @@ Partial Public Class Options
         Me.RefreshPriorityGroupBox.ResumeLayout(False)
         CType(Me.RefreshPriorityTrackBar, System.ComponentModel.ISupportInitialize).EndInit()
         Me.AnonymousStatsGroupBox.ResumeLayout(False)
-        Me.TimeBeforeBarkingNewsReadGroupBox.ResumeLayout(False)
+        Me.TimeBeforeMarkingNewsReadGroupBox.ResumeLayout(False)
         Me.MouseClicksGroupBox.ResumeLayout(False)
         Me.TabControl.ResumeLayout(False)
         Me.ResumeLayout(False)
@@ -1256,7 +1256,7 @@ Partial Public Class Options
         OpenFullNewsClicking.Text = langueINI.ReadString("Options", "OpenFullNewsClicking")
         openInDefaultBrowser.Text = langueINI.ReadString("Options", "OpenInDefaultBrowserWhenDoubleClickingOnAnItem")
         secondsLabel.Text = langueINI.ReadString("Options", "seconds")
-        TimeBeforeBarkingNewsReadGroupBox.Text = langueINI.ReadString("Options", "TimeBeforeMarkingANewsAsRead")
+        TimeBeforeMarkingNewsReadGroupBox.Text = langueINI.ReadString("Options", "TimeBeforeMarkingANewsAsRead")
 
         ' tab parameters
         TabPageParameters.Text = langueINI.ReadString("Options", "Parameters")
@@ -1825,7 +1825,7 @@ Partial Public Class Options
     End Sub
 
     Private Sub testSoundButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles testSoundButton.Click
-        HeardSound(soundFile.Text, 0, SND_FILENAME Or SND_ASYNC)
+        PlaySoundA(soundFile.Text, 0, SND_FILENAME Or SND_ASYNC)
     End Sub
 
     Private Sub TreeviewFontButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeviewFontButton.Click

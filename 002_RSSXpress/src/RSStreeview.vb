@@ -228,7 +228,7 @@ Public Class RSStreeview
 
     ' Marks read, in the database and the tree, the news of the feeds in the folders under node
     ' ("Mark all read" on My feeds, which then does the feeds at its root itself).
-    Public Sub MarkAllFeedsAsUnread(ByVal node As TreeNode)
+    Public Sub MarkAllFeedsAsRead(ByVal node As TreeNode)
         For Each child As TreeNode In node.Nodes
             If isFolder(child) Then
                 For Each feed As TreeNode In child.Nodes

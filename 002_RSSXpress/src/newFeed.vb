@@ -276,7 +276,7 @@ Public Class newFeed
                     newFolderNode = Nothing
                     callerForm.TreeView1.Nodes(0).Expand()
                 End If
-                Dim feedId As Feed
+                Dim feed As Feed
                 ' Root-level feeds are added directly under the root node, not under a folder
                 ' node.
                 If callerForm.TreeView1.isMyFeeds(targetFolder.GetTitle()) Then
@@ -289,7 +289,7 @@ Public Class newFeed
                     Try
                         reader = command.ExecuteReader
                         reader.Read()
-                        feedId = New Feed(reader("id"), reader("folder"), TitleBox.Text, reader("url"), reader("description"), reader("imageUrl"), reader("websiteUrl"), 0, reader("autorefresh"))
+                        feed = New Feed(reader("id"), reader("folder"), TitleBox.Text, reader("url"), reader("description"), reader("imageUrl"), reader("websiteUrl"), 0, reader("autorefresh"))
                     Finally
                         callerForm.connection.Close()
                         If reader IsNot Nothing Then reader.Close()
@@ -298,7 +298,7 @@ Public Class newFeed
                     Dim newFeed As TreeNode = callerForm.TreeView1.Nodes(0).Nodes.Add(TitleBox.Text)
                     newFeed.ImageIndex = 1
                     newFeed.SelectedImageIndex = 1
-                    newFeed.Tag = feedId
+                    newFeed.Tag = feed
                     newFeed.NodeFont = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Regular)
                     newFeed = Nothing
                     callerForm.TreeView1.Nodes(0).Expand()
@@ -315,7 +315,7 @@ Public Class newFeed
                             Try
                                 reader = command.ExecuteReader
                                 reader.Read()
-                                feedId = New Feed(reader("id"), reader("folder"), TitleBox.Text, reader("url"), reader("description"), reader("imageUrl"), reader("websiteUrl"), 0, reader("autorefresh"))
+                                feed = New Feed(reader("id"), reader("folder"), TitleBox.Text, reader("url"), reader("description"), reader("imageUrl"), reader("websiteUrl"), 0, reader("autorefresh"))
                             Finally
                                 callerForm.connection.Close()
                                 If reader IsNot Nothing Then reader.Close()
@@ -323,7 +323,7 @@ Public Class newFeed
                             Dim newFeed As TreeNode = node.Nodes.Add(TitleBox.Text)
                             newFeed.ImageIndex = 1
                             newFeed.SelectedImageIndex = 1
-                            newFeed.Tag = feedId
+                            newFeed.Tag = feed
                             newFeed.NodeFont = New Font(Me.Font.Name, Me.Font.Size, FontStyle.Regular)
                             newFeed = Nothing
                             node.Expand()
@@ -333,7 +333,7 @@ Public Class newFeed
                 ' The refresh is started after the dialog closes, using the id read back from the
                 ' database.
                 Me.Close()
-                callerForm.updateOneFeed_thread(feedId.GetId())
+                callerForm.updateOneFeed_thread(feed.GetId())
             End If
         End If
     End Sub

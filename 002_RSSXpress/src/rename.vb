@@ -52,7 +52,7 @@ Public Class rename
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim treeview As RSStreeview = callerForm.TreeView1
-        Dim alreadyExistingFeed As Boolean = False
+        Dim folderAlreadyExists As Boolean = False
 
         ' Only an empty box is refused; a name of spaces alone passes.
         If NewNameBox.Text = "" Then
@@ -64,10 +64,10 @@ Public Class rename
         If callerForm.TreeView1.isFolder(callerForm.TreeView1.SelectedNode) AndAlso Not callerForm.TreeView1.isMyFeeds(callerForm.TreeView1.SelectedNode) Then
             If callerForm.TreeView1.FolderAlreadyExist(NewNameBox.Text) Then
                 MessageBox.Show(langueINI.ReadString("MsgboxMessage", "ThisNameAlreadyExistsPleaseChooseAnotherOne"), "RSS Xpress", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                alreadyExistingFeed = True
+                folderAlreadyExists = True
             End If
 
-            If Not alreadyExistingFeed Then
+            If Not folderAlreadyExists Then
                 ' OleDb binds parameters by position, so only the order of Add matters, not
                 ' the name @folderName.
                 Dim sqlCommand As New OleDbCommand("UPDATE folders SET folderName=@folderName WHERE id=" & callerForm.TreeView1.SelectedNode.Tag.getId.ToString, callerForm.connection)
