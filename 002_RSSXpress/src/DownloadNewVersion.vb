@@ -68,7 +68,7 @@ Public Class DownloadNewVersion
         Dim response As WebResponse
 
 
-        fr = New FileStream(Application.StartupPath.ToString + "\" + "RSS Xpress setup.exe", FileMode.Create, FileAccess.Write)
+        fr = New FileStream(Application.StartupPath + "\" + "RSS Xpress setup.exe", FileMode.Create, FileAccess.Write)
         request = WebRequest.Create("http://updates.example/" + "RSS Xpress setup.exe")
 
         response = request.GetResponse()
@@ -119,7 +119,7 @@ Public Class DownloadNewVersion
     Private Sub installFile()
         Me.Button1.Enabled = False
 
-        Shell("""" + Application.StartupPath.ToString + "\" + "RSS Xpress setup.exe""", AppWinStyle.NormalFocus, False, -1)
+        Shell("""" + Application.StartupPath + "\" + "RSS Xpress setup.exe""", AppWinStyle.NormalFocus, False, -1)
 
         Me.Close()
     End Sub

@@ -1488,7 +1488,7 @@ Partial Public Class Options
         'and set it to the label that displays the font
         'Update: now the treeview controls the font of the items
         'also the text colors(foreground)
-        TreeviewTestLabel.Font = New System.Drawing.Font(INI.ReadString("Advanced", "treeviewFontName").ToString(), Single.Parse(INI.ReadString("Advanced", "treeviewFontSize").ToString()), FontStyle.Bold)
+        TreeviewTestLabel.Font = New System.Drawing.Font(INI.ReadString("Advanced", "treeviewFontName"), Single.Parse(INI.ReadString("Advanced", "treeviewFontSize")), FontStyle.Bold)
         ' Color.FromName does not throw on an unknown name. It returns a color with an all-zero
         ' ARGB value.
         TreeviewTestLabel.ForeColor = Color.FromName(INI.ReadString("Advanced", "treeviewFontColor"))
@@ -1496,7 +1496,7 @@ Partial Public Class Options
         'and set it to the label that displays the font
         'Update: now the listview controls the font of the items
         'also the text colors(foreground)
-        ListviewTestLabel.Font = New System.Drawing.Font(INI.ReadString("Advanced", "listviewFontName").ToString(), Single.Parse(INI.ReadString("Advanced", "listviewFontSize").ToString()), FontStyle.Bold)
+        ListviewTestLabel.Font = New System.Drawing.Font(INI.ReadString("Advanced", "listviewFontName"), Single.Parse(INI.ReadString("Advanced", "listviewFontSize")), FontStyle.Bold)
         ListviewTestLabel.ForeColor = Color.FromName(INI.ReadString("Advanced", "listviewFontColor"))
 
         ' The flags are cleared after the controls are filled. Only changes made in this session
@@ -1708,12 +1708,12 @@ Partial Public Class Options
         If callerForm.TreeView1.Font.Name = TreeviewTestLabel.Font.Name AndAlso callerForm.TreeView1.Font.Size = TreeviewTestLabel.Font.Size AndAlso callerForm.TreeView1.ForeColor.Name = TreeviewTestLabel.ForeColor.Name Then
         Else
             'save the treeview font name into the ini
-            INI.Write("Advanced", "treeviewFontName", TreeviewTestLabel.Font.Name.ToString)
+            INI.Write("Advanced", "treeviewFontName", TreeviewTestLabel.Font.Name)
             'save the treeview font size into the ini
             INI.Write("Advanced", "treeviewFontSize", TreeviewTestLabel.Font.Size.ToString)
 
             'save the treeview font Color into the ini
-            INI.Write("Advanced", "treeviewFontColor", TreeviewTestLabel.ForeColor.Name.ToString)
+            INI.Write("Advanced", "treeviewFontColor", TreeviewTestLabel.ForeColor.Name)
 
             'set the value to true(indicating that we have successfully changed the font
             TreeListviewfontChanged = True
@@ -1724,12 +1724,12 @@ Partial Public Class Options
         If callerForm.ListView1.Font.Name = ListviewTestLabel.Font.Name AndAlso callerForm.ListView1.Font.Size = ListviewTestLabel.Font.Size AndAlso callerForm.ListView1.ForeColor.Name = ListviewTestLabel.ForeColor.Name Then
         Else
             'save the listview font name into the ini
-            INI.Write("Advanced", "listviewFontName", ListviewTestLabel.Font.Name.ToString)
+            INI.Write("Advanced", "listviewFontName", ListviewTestLabel.Font.Name)
             'save the listview font size into the ini
             INI.Write("Advanced", "listviewFontSize", ListviewTestLabel.Font.Size.ToString)
 
             'save the listview font color into the ini
-            INI.Write("Advanced", "listviewFontColor", ListviewTestLabel.ForeColor.Name.ToString)
+            INI.Write("Advanced", "listviewFontColor", ListviewTestLabel.ForeColor.Name)
 
             'set the value to true(indicating that we have successfully changed the font
             TreeListviewfontChanged = True

@@ -139,7 +139,7 @@ Public Class newFeed
     Private Sub DoneButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoneButton.Click
         ' All four checks together require a title, an address, and either a selected folder or a
         ' new folder name.
-        If TitleBox.Text = "" Or UrlBox.Text = "" Or (ExistingFolderRadio.Checked And (FoldersBox.SelectedIndex = CDbl("-1"))) Or (NewFolderRadio.Checked And NewFolderTextBox.Text = "") Then
+        If TitleBox.Text = "" Or UrlBox.Text = "" Or (ExistingFolderRadio.Checked And (FoldersBox.SelectedIndex = -1)) Or (NewFolderRadio.Checked And NewFolderTextBox.Text = "") Then
             MessageBox.Show(langueINI.ReadString("MsgboxMessage", "PleaseFillAllTheFields"), "RSS Xpress", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Else
             Dim feedsAlready As Boolean = False
