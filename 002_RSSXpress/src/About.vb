@@ -37,7 +37,7 @@ Public Class About
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        VisitLink("http://feedreader.example")
+        VisitLink(Form1.RSSXPressWebsite)
     End Sub
     Private Sub updateLanguage()
         Button1.Text = langueINI.ReadString("About", "CheckForNewVersion")
@@ -60,7 +60,7 @@ Public Class About
     ''' here.
     ''' </summary>
     Public Sub init()
-        VersionNumber.Text = "1.0"
+        VersionNumber.Text = Form1.version
         Button1.Enabled = True
         updateLanguage()
     End Sub
@@ -68,8 +68,7 @@ Public Class About
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim update As New update
         Dim result As Boolean
-        ' Keep this version string in step with VersionNumber in init.
-        result = update.checkNewVersion("http://feedreader.example", "1.0", True)
+        result = update.checkNewVersion(Form1.RSSXPressWebsite, Form1.version, True)
         If Not result Then
             Button1.Enabled = False
         End If

@@ -1899,7 +1899,7 @@ Partial Public Class Options
     End Sub
 
     Private Sub proxyPort_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles proxyPort.Validating
-        If useProxy.Checked Then validateInteger(sender, e, 1, 65535) Else ErrorProvider1.SetError(sender, "")
+        If useProxy.Checked Then validateInteger(sender, e, 1, System.Net.IPEndPoint.MaxPort) Else ErrorProvider1.SetError(sender, "")
     End Sub
 
     Private Sub nbDaysNewsArchived_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles nbDaysNewsArchived.Validating
