@@ -23,7 +23,7 @@ namespace GaltaLor.SyndicationFormats.OPMLDirectories
 		/// <summary>
 		/// Build the base serializer and namespaces.
 		/// </summary>
-		private static void IntializeSerializer()
+		private static void InitializeSerializer()
 		{
 			// The serializer is built once and kept, since building one for a type is costly;
 			// later calls reuse it.
@@ -50,7 +50,7 @@ namespace GaltaLor.SyndicationFormats.OPMLDirectories
 			if (SaveFrom == null)
 				throw new ArgumentNullException("SaveFrom is null.");
 
-			IntializeSerializer();
+			InitializeSerializer();
 
 			FileStream fs;
 			try
@@ -92,7 +92,7 @@ namespace GaltaLor.SyndicationFormats.OPMLDirectories
 			if (SendFrom == null)
 				throw new ArgumentNullException("SendFrom is null.");
 
-			IntializeSerializer();
+			InitializeSerializer();
 
 			// The content type is set before any XML is written to the output stream.
 			Response.ContentType = "text/xml";
@@ -117,7 +117,7 @@ namespace GaltaLor.SyndicationFormats.OPMLDirectories
 			if (FileName == null)
 				throw new ArgumentNullException("FileName is null.");
 
-			IntializeSerializer();
+			InitializeSerializer();
 
 			XmlTextReader stream;
 			try

@@ -295,7 +295,7 @@ Public Class RSStreeview
     End Function
 
     ' Id of the folder already holding a feed with this url, -1 if none.
-    Public Function SearhFeedFolder(ByVal url As String) As Integer
+    Public Function SearchFeedFolder(ByVal url As String) As Integer
         Dim node As TreeNode = findFeed(Nodes(0).Nodes, 0, url)
         If node Is Nothing Then Return -1
         Return node.Parent.Tag.GetId

@@ -144,7 +144,7 @@ Public Class newFeed
         Else
             Dim feedsAlready As Boolean = False
             ' A result of zero or more is the id of the folder that already holds this address.
-            Dim idDuplicate As Integer = callerForm.TreeView1.SearhFeedFolder(UrlBox.Text)
+            Dim idDuplicate As Integer = callerForm.TreeView1.SearchFeedFolder(UrlBox.Text)
             If idDuplicate >= 0 Then
                 feedsAlready = True
                 MessageBox.Show(langueINI.ReadString("MsgboxMessage", "YouHaveAlreadyThisFeedInTheFolder") & " " & callerForm.TreeView1.getFolderName(idDuplicate), "RSS Xpress", MessageBoxButtons.OK, MessageBoxIcon.Warning)
